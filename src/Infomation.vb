@@ -110,8 +110,8 @@ Module Infomation
             If Found Then
                 If Left(str(i).ToString, Len(Dest)) = Dest Then
                     ' This skips Dest and one separator character: with Dest "Version" and the
-                    ' line "Version=1.2", the result is Right(line, 11-7-1) = "1.2".
-                    reValue = Right(str(i).ToString, Len(str(i).ToString) - Len(Dest) - 1)
+                    ' line "Version=1.2", the result is Mid(line, 7+2) = "1.2".
+                    reValue = Mid(str(i).ToString, Len(Dest) + 2)
                     Exit For
                 End If
             End If
