@@ -75,17 +75,17 @@ Module Infomation
             ' This test comes before the header check, so the header line itself is never
             ' collected. Collection stops at the first blank line or the next "[" line.
             If Found = True Then
-                If str(i).ToString.Trim = "" Then
+                If str(i).Trim = "" Then
                     Exit For
                 Else
-                    If Left(str(i).ToString, 1) = "[" Then
+                    If Left(str(i), 1) = "[" Then
                         Exit For
                     Else
-                        reValue.Add(str(i).ToString)
+                        reValue.Add(str(i))
                     End If
                 End If
             End If
-            If str(i).ToString = GroupName Then
+            If str(i) = GroupName Then
                 Found = True
             End If
         Next
@@ -104,14 +104,14 @@ Module Infomation
         str = IO.File.ReadAllLines(File)
         Found = False
         For i = 0 To str.Length - 1
-            If str(i).ToString = Group Then
+            If str(i) = Group Then
                 Found = True
             End If
             If Found Then
-                If Left(str(i).ToString, Len(Dest)) = Dest Then
+                If Left(str(i), Len(Dest)) = Dest Then
                     ' This skips Dest and one separator character: with Dest "Version" and the
                     ' line "Version=1.2", the result is Mid(line, 7+2) = "1.2".
-                    reValue = Mid(str(i).ToString, Len(Dest) + 2)
+                    reValue = Mid(str(i), Len(Dest) + 2)
                     Exit For
                 End If
             End If
