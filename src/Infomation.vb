@@ -53,8 +53,7 @@ Module Infomation
         For Each b In hash
             sb.Append(String.Format("{0:X2}", b))
         Next
-        Dim reValue As String = sb.ToString
-        Return (reValue)
+        Return sb.ToString
     End Function
     ''' <summary>
     ''' The caller passes the bare section name, and the brackets are added here, so "Files" matches
