@@ -92,10 +92,10 @@ Module Infomation
     End Function
     ''' <summary>
     ''' Here Group is compared with the whole line as given, so the caller includes the brackets.
-    ''' After the header, the search runs on into later sections until a line starting with Dest is
+    ''' After the header, the search runs on into later sections until a line starting with Key is
     ''' found, and returns "" if none is.
     ''' </summary>
-    Public Function GetStringFile(ByVal File As String, ByVal Group As String, ByVal Dest As String) As String
+    Public Function GetStringFile(ByVal File As String, ByVal Group As String, ByVal Key As String) As String
         Dim reValue As String = ""
         Dim i As Integer
         Dim str() As String
@@ -107,10 +107,10 @@ Module Infomation
                 Found = True
             End If
             If Found Then
-                If Left(str(i), Len(Dest)) = Dest Then
-                    ' This skips Dest and one separator character: with Dest "Version" and the
+                If Left(str(i), Len(Key)) = Key Then
+                    ' This skips Key and one separator character: with Key "Version" and the
                     ' line "Version=1.2", the result is Mid(line, 7+2) = "1.2".
-                    reValue = Mid(str(i), Len(Dest) + 2)
+                    reValue = Mid(str(i), Len(Key) + 2)
                     Exit For
                 End If
             End If
